@@ -97,6 +97,7 @@ Public Class mFrmSK1232
         Dim IntI As Integer
         For IntI = 2 To 3
             AddHandler cntTextBox(IntI).GotFocus, AddressOf subTextBox_GotFocus
+            AddHandler cntTextBox(IntI).Leave, AddressOf subTextBox_Leave
         Next IntI
 
         CntHP.mcntHP_Init()
@@ -615,8 +616,9 @@ Public Class mFrmSK1232
                 lbl処理区分.Text = gstrフリー処理
             Case 新規
                 Me.BackColor = gcolB新規
-                lbl処理区分.ForeColor = gcolF変更
+                lbl処理区分.ForeColor = gcolF新規
                 lbl処理区分.Text = gstr新規処理
+                mrsSNAME.Enabled = True
             Case 変更
                 Me.BackColor = gcolB変更
                 lbl処理区分.ForeColor = gcolF変更
@@ -893,6 +895,7 @@ Main_EXIT:
             txtITEM.Focus()
             Exit Sub
         End If
+        If fnc使用禁止Check() = False Then Exit Sub
 
         subGetSIZENM()
 
@@ -1116,6 +1119,7 @@ Main_EXIT:
             .mintMain = 6
             .fncSNAME_DataTable_Get_2(gdtbSNAME6)
         End With
+        subSet_TemplateItem(gdtbSNAME6)
     End Sub
 
     Private Sub subSet_TemplateItem(ByVal dtb As DataTable)
