@@ -161,6 +161,7 @@ Public Class MultiRowSheet
     Private mData As TemplateData
     Private mTemplate As New Template With {.mcolCells = New List(Of TemplateCell)}
     Private mlstRows As New List(Of Cell())
+    Private mdicCell As New Dictionary(Of Control, Cell)   'セルのコントロール → セル
     Private mblnAddRow As Boolean
     Private mintRow As Integer = -1                 'カーソル行（-1 = なし）
     Private mintCol As Integer
@@ -329,13 +330,13 @@ Public Class MultiRowSheet
 
     Private Sub subCell_Enter(ByVal sender As Object, ByVal e As EventArgs)
         If mblnInLeave Then Exit Sub
-        Dim cel As Cell = CType(CType(sender, Control).Tag, Cell)
+        Dim cel As Cell = mdicCell(CType(sender, Control))
         subMove(mlstRows.IndexOf(cel.mrow), Array.IndexOf(cel.mrow, cel), True)
     End Sub
 
     '利用者の入力（コードからの書き込みは Cell.subShow が扱う）
     Private Sub subCell_Changed(ByVal sender As Object, ByVal e As EventArgs)
-        Dim cel As Cell = CType(CType(sender, Control).Tag, Cell)
+        Dim cel As Cell = mdicCell(CType(sender, Control))
         If cel.mblnShowing Then Exit Sub
         If cel.mblnCheck Then cel.mobjValue = CType(sender, CheckBox).Checked Else cel.mobjValue = CType(sender, Control).Text
         subEdited(cel)
@@ -393,6 +394,7 @@ Public Class MultiRowSheet
 
     Private Sub subRemoveLast()
         For Each cel As Cell In mlstRows.Last
+            mdicCell.Remove(cel.mctl)
             cel.mctl.Dispose()
         Next
         mlstRows.RemoveAt(mlstRows.Count - 1)
@@ -418,7 +420,7 @@ Public Class MultiRowSheet
             cel.mctl.Text = cel.Text
             AddHandler cel.mctl.TextChanged, AddressOf subCell_Changed
         End If
-        cel.mctl.Tag = cel
+        mdicCell(cel.mctl) = cel                     'Tag はフォームが使うので空けておく
         AddHandler cel.mctl.Enter, AddressOf subCell_Enter
         mpnlBody.Controls.Add(cel.mctl)
     End Sub
@@ -433,6 +435,7 @@ Public Class MultiRowSheet
         Next
         For Each row As Cell() In mlstRows
             For intCol As Integer = 0 To row.Length - 1
+                mdicCell.Remove(row(intCol).mctl)
                 row(intCol).mctl.Dispose()
                 subNewControl(row(intCol), intCol)
             Next
