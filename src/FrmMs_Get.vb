@@ -18,12 +18,18 @@ Public Class FrmMs_Get
     Public mblnOutFlag As Boolean           'True=選択あり
     Public mlngOutCD As Long
     Public mstrOutNM As String
+    Private mctl呼出し元 As Control           '表示前にフォーカスのあった項目
 
     ''******************** 表示　****************************
     '   目　　的：表示のたびに条件を表示し一覧を読み直す
     '**************************************************************** 
     Private Sub FrmMs_Get_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
-        If Not Me.Visible Then Exit Sub
+        If Not Me.Visible Then
+            'Mono は閉じた後に呼出し元の項目へフォーカスを戻さないので、ここで戻す
+            If mctl呼出し元 IsNot Nothing Then mctl呼出し元.Focus()
+            Exit Sub
+        End If
+        mctl呼出し元 = Application.OpenForms(0).ActiveControl
         mblnOutFlag = False
         pnlCond1.Visible = mblnInCond1_Flag
         lblCond1.Text = mstrInCond1_Name

@@ -1,10 +1,10 @@
 Option Explicit On
 Namespace cntFkeyPanel
     ''' <summary>
-    ''' Ｆキーパネル。12 個のボタン（1 ページ目 F1-F12、2 ページ目 13-24）とメッセージ行、プログレスバー。
+    ''' Ｆキーパネル（パネル）。12 個のボタン（1 ページ目 F1-F12、2 ページ目 13-24）とメッセージ行、プログレスバー。
     ''' </summary>
     Public Class cntFkeyPanel
-        Inherits UserControl
+        Inherits Panel
 
         ''******************** 呼び出し側がセットする値　**********************
         Public mcntFPintF_FUNC(24) As Boolean          'キーの有効フラグ
@@ -45,7 +45,6 @@ Namespace cntFkeyPanel
                     .Tag = intI
                     .SetBounds(4 + (intI - 1) * 80 + ((intI - 1) \ 4) * 20, 26, 78, 70)
                     .Font = New Font("ＭＳ ゴシック", 12)
-                    .TabStop = False
                     AddHandler .Pressed, AddressOf subBtn_Pressed
                     AddHandler .MouseUp, AddressOf subBtn_MouseUp
                     AddHandler .Click, AddressOf subBtn_Click

@@ -2,7 +2,7 @@ Option Explicit On
 ''' <summary>
 ''' SK1232 の共通モジュール。Sub Main、設定ファイルの読み書き、画面が参照するグローバル変数を持つ。
 ''' </summary>
-Module modSK1232
+Public Module modSK1232
     ''******************** 定数　**********************
     Public Const gstrPGMID As String = "SK1232"
     Public Const gstrName As String = "SK1232"
