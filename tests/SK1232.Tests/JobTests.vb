@@ -5,38 +5,6 @@ Option Explicit On
 Public Class JobTests
     Inherits clsSK1232Test
 
-    '一覧ダイアログでコードの行を選んで 選択（btn選択）を押す
-    Protected Sub subChoose(ByVal lngCD As Long)
-        subAnswer(Sub(frm)
-                      Dim dgv As DataGridView = fncCtl(Of DataGridView)("dgvList", frm)
-                      dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CLng(r.Cells(0).Value) = lngCD).Cells(0)
-                      fncButton(frm, "btn選択").PerformClick()
-                  End Sub)
-    End Sub
-    Protected Sub subPassWord(ByVal strPass As String)
-        subAnswer(Sub(frm)
-                      fncCtl(Of TextBox)("txtPassWord", frm).Text = strPass
-                      fncButton(frm, "btnOK").PerformClick()
-                  End Sub)
-    End Sub
-    Protected ReadOnly Property CntHP As cntHaedPanel.cntHeadPanel
-        Get
-            Return fncCtl(Of cntHaedPanel.cntHeadPanel)("CntHP")
-        End Get
-    End Property
-    Protected ReadOnly Property CntFP As cntFkeyPanel.cntFkeyPanel
-        Get
-            Return fncCtl(Of cntFkeyPanel.cntFkeyPanel)("CntFP")
-        End Get
-    End Property
-    Protected Function fnc処理区分() As String
-        Return fncCtl(Of Label)("lbl処理区分").Text
-    End Function
-    Protected Sub subF12(ByVal strAnswer As String)
-        subAnswer(strAnswer)
-        subKey(Keys.F12)
-    End Sub
-
     <Fact>
     Public Sub J01_起動と担当者チェック()
         glngIni担当者 = 99                        'TANTO に無い担当者 → 担当者検索で 7 を選ぶ
@@ -54,6 +22,7 @@ Public Class JobTests
         subItem("10")
         Assert.Equal("Tシャツ", txtNM.Text)
         Assert.Equal("サイズ区分：11", fncCtl(Of Label)("lblSIZEKUBN").Text)
+        Assert.Equal("", fncCtl(Of Label)("lblMemo1").Text)   '抜けた時にガイドメモを消す
     End Sub
 
     <Fact>
@@ -77,6 +46,7 @@ Public Class JobTests
         subItem("40")
         Assert.Equal("新規処理", fnc処理区分)
         Assert.Equal(1, mrsSNAME.MaxMRows)
+        Assert.Contains("  12 : フリー", CType(mrsSNAME.Template.Cells(0, 0).Editor, GrapeCity.Win.ElTabelle.Editors.ComboBoxEditor).Items.Cast(Of String))
         subCell(0, "SUB", "2")
         subCell(1, "SUB", "  12 : フリー")          'ドロップダウンから選んだ形
         Assert.Equal(3, mrsSNAME.MaxMRows)

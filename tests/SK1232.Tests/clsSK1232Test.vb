@@ -128,6 +128,38 @@ Public MustInherit Class clsSK1232Test
         Return String.Join(",", lst)
     End Function
 
+    '一覧ダイアログでコードの行を選んで 選択（btn選択）を押す
+    Protected Sub subChoose(ByVal lngCD As Long)
+        subAnswer(Sub(frm)
+                      Dim dgv As DataGridView = fncCtl(Of DataGridView)("dgvList", frm)
+                      dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CLng(r.Cells(0).Value) = lngCD).Cells(0)
+                      fncButton(frm, "btn選択").PerformClick()
+                  End Sub)
+    End Sub
+    Protected Sub subPassWord(ByVal strPass As String)
+        subAnswer(Sub(frm)
+                      fncCtl(Of TextBox)("txtPassWord", frm).Text = strPass
+                      fncButton(frm, "btnOK").PerformClick()
+                  End Sub)
+    End Sub
+    Protected ReadOnly Property CntHP As cntHaedPanel.cntHeadPanel
+        Get
+            Return fncCtl(Of cntHaedPanel.cntHeadPanel)("CntHP")
+        End Get
+    End Property
+    Protected ReadOnly Property CntFP As cntFkeyPanel.cntFkeyPanel
+        Get
+            Return fncCtl(Of cntFkeyPanel.cntFkeyPanel)("CntFP")
+        End Get
+    End Property
+    Protected Function fnc処理区分() As String
+        Return fncCtl(Of Label)("lbl処理区分").Text
+    End Function
+    Protected Sub subF12(ByVal strAnswer As String)
+        subAnswer(strAnswer)
+        subKey(Keys.F12)
+    End Sub
+
     ''' <summary>次に開くメッセージボックスのボタン（"OK" "Yes" "No"）を押す。</summary>
     Protected Sub subAnswer(ByVal strButton As String)
         mqueAnswer.Enqueue(Sub(frm) fncButton(frm, strButton).PerformClick())
