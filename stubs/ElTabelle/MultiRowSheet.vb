@@ -479,8 +479,9 @@ Public Class MultiRowSheet
         Next
     End Sub
 
-    Protected Overrides Sub OnResize(ByVal e As EventArgs)
-        MyBase.OnResize(e)
+    'フォームの自動スケールが中のコントロールまで広げた後も並べ直す
+    Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+        MyBase.OnLayout(e)
         subArrange()
     End Sub
 
