@@ -99,7 +99,6 @@ Public Class FrmMs_Get
         End If
     End Sub
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-        mblnOutFlag = False
         Me.Close()
     End Sub
     ''******************** 再検索　****************************

@@ -20,7 +20,6 @@ Public Class FrmPassWord
         Me.Close()
     End Sub
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-        mintPassWord = 0
         Me.Close()
     End Sub
 End Class

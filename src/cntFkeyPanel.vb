@@ -25,7 +25,6 @@ Namespace cntFkeyPanel
 
         Public Sub New()
             Size = New Size(1012, 100)
-            SetStyle(ControlStyles.Selectable, False)      'パネル自体はフォーカスを取らない
         End Sub
 
         ''******************** パネル作成　**********************
