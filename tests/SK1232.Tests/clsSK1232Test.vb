@@ -38,9 +38,11 @@ Public MustInherit Class clsSK1232Test
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Dim lstMsg As New List(Of String)(mlstMsg)      '画面を閉じる時に出るものは数えない（タイマーが閉じる）
         If mfrm IsNot Nothing Then mfrm.Dispose()
         mtmr.Stop()
         Assert.Empty(mqueAnswer)
+        Assert.DoesNotContain(lstMsg, Function(str) str.StartsWith("予期しない画面"))
     End Sub
 
     Protected Sub subWait(Optional ByVal intMs As Integer = 300)
