@@ -138,6 +138,7 @@ Public Class JobTests
                       fncButton(frm, "btnOK").PerformClick()
                   End Sub)
         subKey(Keys.F5 Or Keys.Shift)
+        Assert.True(txtITEM.Focused)               '閉じた後もキーはアイテムボックスへ
         Assert.Contains("実行chk=0", IO.File.ReadAllLines(gstrAPL_PATH & gstrIni_File))
         subKey(Keys.F3)                            '起動時の処理区分 = 変更
         Assert.Equal("変更処理", fnc処理区分)
