@@ -355,7 +355,7 @@ Public Class mFrmSK1232
     '**************************************************************** 
     Private Sub sub画面項目セット処理()
         ' Replaces the startup text in header slot 0 with the first memo of the ID line.
-        CntHP.mcntHP_NAME(0) = (mudt項目Data(1).mstrMemo1).Trim
+        CntHP.mcntHP_NAME(0) = Trim(mudt項目Data(1).mstrMemo1)
         ' 見出し（メイン）
         With lblMain
             .Visible = True
@@ -595,6 +595,7 @@ Public Class mFrmSK1232
             ' The panel page is redrawn after the settings dialog closes.
             Dim ObjkeiSet As New FrmSK1232_設定
             ObjkeiSet.ShowDialog()
+            ObjkeiSet.Dispose()
             ObjkeiSet = Nothing
             CntFP.cntsubFP_Disp(1)
         End If
@@ -1366,20 +1367,21 @@ Main_EXIT:
 
         End Select
         ' Slot numbers run one ahead of sheet rows: row 0 is slot 1, and slot 0 is the
-        ' single-record request area. This grows the array just far enough for the current row,
-        ' and Preserve keeps the slots already there.
-        ReDim Preserve gobjSNAME.mudtSNAME(intMaxRow)
+        ' single-record request area. This grows the array when the current row has no slot yet,
+        ' never shrinks it, and Preserve keeps the slots already there.
+        ReDim Preserve gobjSNAME.mudtSNAME(Math.Max(intMaxRow, UBound(gobjSNAME.mudtSNAME)))
         Select Case strKey
             Case "SUB"
                 If fnc2ndCode_Chk(intSizeCD, intRow) = False Then
                     e.Cancel = True               '次の項目に移らない
-                    ' A duplicate restores the code stored for this row's slot, or "0" with a
-                    ' blank name when the slot holds none.
+                    ' A duplicate restores the code and name stored for this row's slot, or "0"
+                    ' with a blank name when the slot holds none.
                     If gobjSNAME.mudtSNAME(intMaxRow).mlngSUB = 0 Then
                         mrsSNAME(intRow, strKey).Text = "0"
                         mrsSNAME(intRow, "NM").Text = ""
                     Else
                         mrsSNAME(intRow, strKey).Value = gobjSNAME.mudtSNAME(intMaxRow).mlngSUB
+                        mrsSNAME(intRow, "NM").Text = gobjSNAME.mudtSNAME(intMaxRow).mstrNM
                     End If
                     mrsSNAME.KeyAction(CType(3, MKeyAction))
                     mrsSNAME.KeyAction(CType(2, MKeyAction))
@@ -1439,10 +1441,9 @@ Main_EXIT:
         Dim blnOk As Boolean
 
         With gobjSNAME
-            ' ReDim without Preserve drops every earlier entry of mudtSNAME, including the per-row
-            ' copies subテーブル表示 stored in slots 1 and up. Afterwards only slot 0, the lookup key,
-            ' is set.
-            ReDim .mudtSNAME(0)
+            ' Only slot 0, the lookup key, is cleared and set. The per-row copies subテーブル表示
+            ' stored in slots 1 and up stay.
+            .subその他名_Clear_All()
             .mudtSNAME(0).mintKAISYA = gintIni会社
             .mudtSNAME(0).mintMAIN = 6
             .mudtSNAME(0).mlngSUB = intWorkCD
@@ -1466,7 +1467,7 @@ Main_EXIT:
         Dim intMaxRow As Integer
         Dim intRow As Integer = mrsSNAME.MaxMRows
         Dim intI As Integer = 0
-        intMaxRow = intI + 1
+        intMaxRow = intNowRow + 1
 
         fnc2ndCode_Chk = True
         '初期値のコードはゼロ
@@ -1480,7 +1481,8 @@ Main_EXIT:
         For intI = 0 To intRow - 2
             '   ここで現在行がＩと同じならば省く
             If intNowRow <> intI Then
-                If intWorkCD = CInt(mrsSNAME(intI, "SUB").Text) Then
+                ' An empty code cell reads as 0 and matches no code.
+                If intWorkCD = Val(mrsSNAME(intI, "SUB").Text) Then
                     MsgBox("サイズコードはすでに登録されています")
                     gobjSNAME.mudtSNAME(intMaxRow).mblnSkipFlag = True          '登録更新スキップ
                     ' After a duplicate, adding rows stays off until a valid code or an inserted

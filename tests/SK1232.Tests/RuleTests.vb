@@ -35,6 +35,12 @@ Public Class RuleTests
         subCell(3, "SUB", "3")                     '行 1 と重複
         Assert.Equal("サイズコードはすでに登録されています", mlstMsg.Last)
         Assert.Equal({"3", "SUB", "0"}, {CStr(mrsSNAME.ActiveMRowIndex), mrsSNAME.ActiveCellKey, mrsSNAME(3, "SUB").Text})
+        subAnswer("OK")
+        subCell(0, "SUB", "4")                     '読み込んだ行を重複に → 元のコードと名称に戻る
+        Assert.Equal({"2", "S"}, {mrsSNAME(0, "SUB").Text, mrsSNAME(0, "NM").Text})
+        subCell(1, "SUB", "")                      'コードを消した行があっても次のコードは調べられる
+        subCell(3, "SUB", "5")
+        Assert.Equal("LL", mrsSNAME(3, "NM").Text)
     End Sub
 
     <Fact>
