@@ -2,8 +2,12 @@
 # PostgreSQL (127.0.0.1) を起動し、ロールとデータベース sk1232 を作り、スキーマとサンプルデータを入れ直す
 set -euo pipefail
 cd "$(dirname "$0")"
-read -r ver name _ < <(pg_lsclusters -h | head -1)
-pg_ctlcluster "$ver" "$name" start 2>/dev/null || true
+read -r ver name port _ < <(pg_lsclusters -h | head -1)
+if ! pg_ctlcluster "$ver" "$name" status >/dev/null 2>&1; then
+    # 止まったサーバーが残したソケットのロックは、別のプロセスが同じ PID を持つと起動を止める
+    rm -f "/var/run/postgresql/.s.PGSQL.$port.lock"
+    pg_ctlcluster "$ver" "$name" start
+fi
 sql() { su postgres -c "psql -tAqc \"$1\""; }
 [ "$(sql "SELECT 1 FROM pg_roles WHERE rolname='sk1232'")" = 1 ] || sql "CREATE ROLE sk1232 LOGIN PASSWORD 'sk1232'"
 [ "$(sql "SELECT 1 FROM pg_database WHERE datname='sk1232'")" = 1 ] || su postgres -c "createdb -O sk1232 sk1232"
