@@ -2,10 +2,11 @@
 # PostgreSQL (127.0.0.1) を起動し、ロールとデータベース sk1232 を作り、スキーマとサンプルデータを入れ直す
 set -euo pipefail
 cd "$(dirname "$0")"
-read -r ver name port _ < <(pg_lsclusters -h | head -1)
-if ! pg_ctlcluster "$ver" "$name" status >/dev/null 2>&1; then
-    # 止まったサーバーが残したソケットのロックは、別のプロセスが同じ PID を持つと起動を止める
-    rm -f "/var/run/postgresql/.s.PGSQL.$port.lock"
+read -r ver name port _ _ data _ < <(pg_lsclusters -h | head -1)
+# 止まったサーバーが残した PID ファイルとソケットのロックは、別のプロセスが同じ PID を持つと
+# 動いていると見なされ、起動を止める。サーバーが応答しない (pg_isready が 2) ときだけ消して起動する
+if pg_isready -q -p "$port"; [ $? = 2 ]; then
+    rm -f "$data/postmaster.pid" "/var/run/postgresql/.s.PGSQL.$port.lock" "/var/run/postgresql/$ver-$name.pid"
     pg_ctlcluster "$ver" "$name" start
 fi
 sql() { su postgres -c "psql -tAqc \"$1\""; }
