@@ -326,8 +326,7 @@ Public Class mFrmSK1232
     ' 戻り値　：
     ' 備　　考：
     '**************************************************************** 
-    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim intJ As Integer = intI
+    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intJ As Integer)
         mudt項目Data(intJ).mstrName = strData(0)
         mudt項目Data(intJ).mintLevel = CInt(strData(1))
         mudt項目Data(intJ).mintTag = CInt(strData(2))
@@ -339,12 +338,11 @@ Public Class mFrmSK1232
         mudt項目Data(intJ).mintIndex = CInt(strData(8))
         mudt項目Data(intJ).mintTabStop = CInt(strData(9))
         mudt項目Data(intJ).mintHome = CInt(strData(10))
-        ' Fields 11, 12 and 13 are read through the F検索, F実行 and F担当 constants, so renumbering
-        ' those keys changes which field lands here. Every definition line needs at least 14
-        ' comma-separated fields, or this raises IndexOutOfRangeException.
-        mudt項目Data(intJ).mstrNewSet = (strData(F検索))
-        mudt項目Data(intJ).mstrMemo1 = (strData(F実行))
-        mudt項目Data(intJ).mstrMemo2 = (strData(F担当))
+        ' Every definition line needs at least 14 comma-separated fields, or this raises
+        ' IndexOutOfRangeException.
+        mudt項目Data(intJ).mstrNewSet = strData(11)
+        mudt項目Data(intJ).mstrMemo1 = strData(12)
+        mudt項目Data(intJ).mstrMemo2 = strData(13)
     End Sub
     ''******************** 画面項目のセット　**********************
     '   目　　的：ヘッダ情報及び画面項目のセット処理
@@ -359,7 +357,7 @@ Public Class mFrmSK1232
         ' 見出し（メイン）
         With lblMain
             .Visible = True
-            .Text = (mudt項目Data(2).mstrName)
+            .Text = mudt項目Data(2).mstrName
             .Top = mudt項目Data(2).mintLine
             .Left = mudt項目Data(2).mintPos1
         End With
@@ -689,8 +687,7 @@ Public Class mFrmSK1232
             .mlngInCond2_From = 0           '検索開始-5
             .mlngInCond2_To = 0             '検索開始-6
             .mintInMode = intMode           'MODE 0=OUTPUT 1＝検索
-            ' Master number 13 is passed by way of the F担当 constant.
-            .mintInMaster = F担当
+            .mintInMaster = 13
             .mintInKaisya = gintIni会社
             mblnChk_Cancel = True
             .mbln選択 = True
@@ -1383,8 +1380,8 @@ Main_EXIT:
                         mrsSNAME(intRow, strKey).Value = gobjSNAME.mudtSNAME(intMaxRow).mlngSUB
                         mrsSNAME(intRow, "NM").Text = gobjSNAME.mudtSNAME(intMaxRow).mstrNM
                     End If
-                    mrsSNAME.KeyAction(CType(3, MKeyAction))
-                    mrsSNAME.KeyAction(CType(2, MKeyAction))
+                    mrsSNAME.KeyAction(MKeyAction.PreviousCell)
+                    mrsSNAME.KeyAction(MKeyAction.NextCell)
                     mrsSNAME.ActiveCellKey = "SUB"
                 Else
                     ' Turns back on the automatic new row that fnc2ndCode_Chk switches off on a
@@ -1530,12 +1527,11 @@ Main_EXIT:
             ' 3,変更しました".
             strMsg = strMsg & " ," & "アイテム" & " : " & Format(mintBUMON_CD, "#0")
             strMsg = strMsg & " ," & "サイズ区分コード" & " : " & Format(mintMain, "#0")
-            ' 1, 2 and 3 are the 新規, 変更 and 削除 modes.
-            If mint処理区分 = 1 Then
+            If mint処理区分 = 新規 Then
                 strMsg = strMsg & "," & "登録しました"
-            ElseIf mint処理区分 = 2 Then
+            ElseIf mint処理区分 = 変更 Then
                 strMsg = strMsg & "," & "変更しました"
-            ElseIf mint処理区分 = 3 Then
+            ElseIf mint処理区分 = 削除 Then
                 strMsg = strMsg & "," & "削除しました"
             End If
 
@@ -1543,11 +1539,11 @@ Main_EXIT:
             strLog = "clsSNAME" & strMsg & " 担当者" & " : " & Format(CLng(CntHP.mcntHP_NAME(8)), "#0")
             gobjCommDB.psbログ出力(strLog)
 
-            If mint処理区分 = 1 Then
+            If mint処理区分 = 新規 Then
                 CntFP.mcntFPstrMsg = "アイテム" & ": " & CStr(mintBUMON_CD) & " のサイズ区分を" & "新規登録しました。"
-            ElseIf mint処理区分 = 2 Then
+            ElseIf mint処理区分 = 変更 Then
                 CntFP.mcntFPstrMsg = "アイテム" & " : " & CStr(mintBUMON_CD) & " のサイズ区分を" & "変更登録しました。"
-            ElseIf mint処理区分 = 3 Then
+            ElseIf mint処理区分 = 削除 Then
                 CntFP.mcntFPstrMsg = "アイテム" & " : " & CStr(mintBUMON_CD) & " のサイズ区分を" & "削除しました。"
             End If
 
