@@ -283,7 +283,6 @@ Public Class mFrmSK1232
         mstrXml画面定義_File = gstrAPL_PATH & mstr画面定義_File
         'Xmlファイル
         Dim sr As New System.IO.StreamReader(mstrXml画面定義_File, Shift_JIS)
-        Dim DS As XmlData = Nothing
         Try
             mXml画面定義 = CType(serializer.Deserialize(sr), XmlData)
             sr.Close()
@@ -372,7 +371,6 @@ Public Class mFrmSK1232
             mbln有効(2) = True
         End With
         ' 見出し（サブ）
-        Dim IntI As Integer = 3
         gobjSNAME.mbln有効(3) = False
         mbln有効(3) = False
         With txtNM
@@ -661,7 +659,6 @@ Public Class mFrmSK1232
     ' 備　　考：0から９の数値が入っていたら検索を呼ぶ　それ以外を受付けない
     '**************************************************************** 
     Private Sub subHome_Key_Down(ByVal intTag As Integer)
-        Dim CntFP_F11 As Integer = 5
         sb検索ByMasterGet(intTag)
     End Sub
 
@@ -714,9 +711,6 @@ Public Class mFrmSK1232
     ' 備　　考：フレックスＩｄがある時に可能
     ''********************************************************************************** 
     Private Sub sb検索ByMasterGet(ByVal intTag As Integer)
-        Dim intMASTER_SUB As Integer = 5
-        Dim intSUB_NM As Integer
-        Dim intMASTER As Integer = F担当            'マスター
         ' mintHome picks the master to search. Tag 0 carries 14 and opens the staff search; tag 2
         ' carries 5 and opens the item search.
         Dim intHOME As Integer = mudt項目Data(intTag).mintHome
@@ -1050,7 +1044,7 @@ Main_EXIT:
 
         mrsSNAME.MaxMRows = 0
         Dim blnOk As Boolean
-        Dim blnRec As Integer
+        Dim intRec As Integer
         With gobjSNAME
             .mintKaisya = gintIni会社
             .mintMain = mintMain
@@ -1061,9 +1055,9 @@ Main_EXIT:
         ' The result of fncSNAME_SubCheck picks the path: codes already registered under mintMain
         ' lead to fnc判定_Get, none to Fnc判定_Noget.
         If blnOk = True Then
-            blnOk = fnc判定_Get(blnRec)
+            blnOk = fnc判定_Get(intRec)
         Else
-            blnOk = Fnc判定_Noget(blnRec)
+            blnOk = Fnc判定_Noget(intRec)
         End If
 
         Return (blnOk)
@@ -1099,8 +1093,6 @@ Main_EXIT:
     ' 備　　考：頭１柵　分布
     '**************************************************************** 
     Private Sub subGetSIZENM()
-        Dim strNM As String = ""
-
         Dim sCl(0) As DataColumn
 
         ' The columns and the primary key on CD are added only on first use, because gdtbSNAME6 is
@@ -1235,9 +1227,7 @@ Main_EXIT:
     ' 備　　考：
     '**************************************************************** 
     Private Sub subテーブル表示(ByVal blnRet As Boolean)
-        Const W_EMP As String = ""
-
-        Dim i, intCol As Integer     'COLUMN数
+        Dim intCol As Integer     'COLUMN数
         Dim intRow As Integer = 0   'ROW数
         Dim intMaxRow As Integer = 0   'ＲＯＷ数
 
@@ -1313,18 +1303,9 @@ Main_EXIT:
         Dim intMaxRow As Integer = 0
 
         Dim intRow As Integer = 0
-        Dim intRowCount As Integer
         Dim strKey As String
-        Dim intMaxRows As Integer
         Dim intSizeCD As Integer = 0           'シート
-        Dim strSizeNM As String
         Dim strWORK_NM As String = ""
-
-        Dim dblSUB As Decimal = Nothing
-        Dim dblSUB_old As Decimal
-
-        '総ロー数
-        intRowCount = gDBTable.Rows.Count
 
         'HEADERにカーソルが合わさっている時の戻り動作に対応
 
@@ -1608,22 +1589,22 @@ Main_EXIT:
 
     Private Function Fnc品番区分_Insert() As Boolean
         Fnc品番区分_Insert = True
-        Dim intMain As Integer = mrsSNAME.MaxMRows
+        Dim intRow As Integer
 
         With gobjSNAME
-            For intMain = 0 To mrsSNAME.MaxMRows - 1
+            For intRow = 0 To mrsSNAME.MaxMRows - 1
                 ' Rows with an empty code or a ticked DELFLAG are left out. The old rows are
                 ' already gone, so ticking DELFLAG is what removes a code in change mode.
-                If CStr(mrsSNAME(intMain, "SUB").Value) = Nothing Or CBool(mrsSNAME(intMain, "DELFLAG").Value) Then Continue For
+                If CStr(mrsSNAME(intRow, "SUB").Value) = Nothing Or CBool(mrsSNAME(intRow, "DELFLAG").Value) Then Continue For
                     ' Codes of zero or below are never written.
-                    If CInt(mrsSNAME(intMain, "SUB").Value) > 0 Then
+                    If CInt(mrsSNAME(intRow, "SUB").Value) > 0 Then
                         .mintKaisya = gintIni会社
                         .mintMain = mintMain
-                        .mlngSub = CInt(mrsSNAME(intMain, "SUB").Value)
+                        .mlngSub = CInt(mrsSNAME(intRow, "SUB").Value)
                         .subその他名_Clear_All()
                         ' Slot 0 carries the name, terminal and program ID for each insert. The
                         ' key goes in mintKaisya, mintMain and mlngSub.
-                        .mudtSNAME(0).mstrNM = mrsSNAME(intMain, "NM").Value
+                        .mudtSNAME(0).mstrNM = mrsSNAME(intRow, "NM").Value
                         .mudtSNAME(0).mintTNMTNO = gintIni端末
                         .mudtSNAME(0).mstrPGMID = gstrPGMID
                         ' The first failed insert ends the loop and returns False, so nothing is
