@@ -1,12 +1,12 @@
 Option Explicit On
 ''' <summary>
-''' 仕事（J1～J14）ごとに一つ。画面を Sub Main と同じく開き、利用者と同じ操作で動かす。
+''' 仕事ごとに一つ。画面を Sub Main と同じく開き、利用者と同じ操作で動かす。
 ''' </summary>
 Public Class JobTests
     Inherits clsSK1232Test
 
     <Fact>
-    Public Sub J01_起動と担当者チェック()
+    Public Sub 起動と担当者チェック()
         glngIni担当者 = 99                        'TANTO に無い担当者 → 担当者検索で 7 を選ぶ
         subChoose(7)
         subStart()
@@ -17,7 +17,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J02_アイテムの引当()
+    Public Sub アイテムの引当()
         subStart()
         subItem("10")
         Assert.Equal("Tシャツ", txtNM.Text)
@@ -26,7 +26,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J03_変更登録()
+    Public Sub 変更登録()
         subStart()
         subItem("10")
         Assert.Equal("変更処理", fnc処理区分)
@@ -41,7 +41,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J04_新規登録()
+    Public Sub 新規登録()
         subStart()
         subItem("40")
         Assert.Equal("新規処理", fnc処理区分)
@@ -56,7 +56,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J05_削除()
+    Public Sub 削除()
         subStart()
         subKey(Keys.F8)
         subItem("30")
@@ -67,7 +67,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J06_処理区分キー()
+    Public Sub 処理区分キー()
         subStart()
         For Each objMode In {({Keys.F6, "新規処理", gcolB新規}), ({Keys.F7, "変更処理", gcolB変更}), ({Keys.F8, "削除処理", gcolB削除}), ({Keys.F5, "フリー処理", gcolBフリー})}
             subKey(CType(objMode(0), Keys))
@@ -77,7 +77,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J07_中止と終了()
+    Public Sub 中止と終了()
         subStart()
         subItem("10")
         subKey(Keys.F3)
@@ -88,7 +88,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J08_アイテム検索()
+    Public Sub アイテム検索()
         subStart()
         txtITEM.Focus()
         subChoose(20)
@@ -98,7 +98,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J09_サイズ一覧から検索()
+    Public Sub サイズ一覧から検索()
         subStart()
         subChoose(40)
         subKey(Keys.F11)
@@ -107,7 +107,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_サイズ一覧出力()
+    Public Sub サイズ一覧出力()
         subStart()
         Dim strList As String = ""
         subAnswer(Sub(frm)
@@ -121,7 +121,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J11_担当者変更()
+    Public Sub 担当者変更()
         subStart()
         subChoose(8)
         subPassWord("1234")
@@ -130,7 +130,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J12_設定()
+    Public Sub 設定()
         subStart()
         subAnswer(Sub(frm)
                       fncCtl(Of CheckBox)("chk実行chk", frm).Checked = False
@@ -148,7 +148,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J13_Fキーパネル()
+    Public Sub Fキーパネル()
         subStart()
         subRaiseKey("OnKeyDown", Keys.ShiftKey Or Keys.Shift)
         Assert.Contains(CntFP.Controls.OfType(Of Button), Function(b) b.Text.EndsWith("担当者"))
@@ -162,7 +162,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J14_更新ログ()
+    Public Sub 更新ログ()
         Dim strLog As String = IO.Path.Combine(gstrAPL_PATH, gstrIniLog)
         IO.File.Delete(strLog)
         subStart()
